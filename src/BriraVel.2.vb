@@ -257,8 +257,7 @@ Partial Public Class BriraVel
                         tsslbLoadInd.Text() = "Access denied!"
                     End If
                     iFaza = 60
-                End If
-                If iKontrolAdresa = iPage Then
+                ElseIf iKontrolAdresa = iPage Then
                     iFaza = 110
                     iPage = 1024
                     If tsmRus.Checked = True Then 'Russian selected
