@@ -13,6 +13,8 @@ Public Class SensorReadTests
         BitConverter.GetBytes(5).CopyTo(image, 1116)
         BitConverter.GetBytes(CShort(32)).CopyTo(image, 1120)
         BitConverter.GetBytes(CShort(16)).CopyTo(image, 1122)
+        BitConverter.GetBytes(CShort(100)).CopyTo(image, 1124)
+        BitConverter.GetBytes(CShort(50)).CopyTo(image, 1126)
         Nodes(image, 0, {990, 0}, {1000, 0}, {2000, 0.5}, {3000, 0.25}, {3030, 1000000})
         Nodes(image, 1, {495, 0}, {500, 0}, {1500, 2}, {1515, 1000000})
         Return image
