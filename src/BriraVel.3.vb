@@ -775,6 +775,22 @@ Partial Public Class BriraVel
         End Try
     End Sub
 
+    Private Sub btnAppDownZapis_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAppZapis.Click, btnDownZapis.Click
+        ' Swaps the current record with its neighbour above or below, renumbers column 0 as
+        ' btnDeleteZap_Click does and keeps the moved record current. At either end nothing moves.
+        If DataGridView1.CurrentRow Is Nothing Then Exit Sub
+        Dim iRow As Integer = DataGridView1.CurrentRow.Index
+        Dim iNew As Integer = iRow + If(sender Is btnAppZapis, -1, 1)
+        If iRow >= DTDate(uiSelTable).Rows.Count Or iNew < 0 Or iNew >= DTDate(uiSelTable).Rows.Count Then Exit Sub
+        Dim oZapis() As Object = DTDate(uiSelTable).Rows(iRow).ItemArray
+        DTDate(uiSelTable).Rows(iRow).ItemArray = DTDate(uiSelTable).Rows(iNew).ItemArray
+        DTDate(uiSelTable).Rows(iNew).ItemArray = oZapis
+        For x As Integer = 0 To DTDate(uiSelTable).Rows.Count - 1
+            DTDate(uiSelTable).Rows(x).Item(0) = (x + 1)
+        Next
+        DataGridView1.CurrentCell = DataGridView1.Rows(iNew).Cells(DataGridView1.CurrentCell.ColumnIndex)
+    End Sub
+
     Private Sub btnDeleteAllZap_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDeleteAllZap.Click
         Dim Result As DialogResult
         If tsmRus.Checked = True Then Result = MessageBox.Show("Вы хотите удалить все записи?", "Внимание!", MessageBoxButtons.YesNo, MessageBoxIcon.Warning)
