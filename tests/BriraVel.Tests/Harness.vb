@@ -102,11 +102,12 @@ Friend Class Harness
         Return Sub(box) box.GetType().GetMethod(button & "Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(box, {box, EventArgs.Empty})
     End Function
 
-    ''' <summary>Types the text into an input box and presses its OK button.</summary>
+    ''' <summary>Types the text (Nothing keeps the offered one) into an input box or a file dialog and presses OK, Save or Open.</summary>
     Public Shared Function Type(text As String) As Action(Of Form)
         Return Sub(box)
-                   AllControls(box).OfType(Of TextBox)().First().Text = text
-                   box.AcceptButton.PerformClick()
+                   Dim field = AllControls(box).First(Function(c) TypeOf c Is TextBox OrElse (TypeOf c Is ComboBox AndAlso CType(c, ComboBox).DropDownStyle = ComboBoxStyle.DropDown))
+                   If text IsNot Nothing Then field.Text = text
+                   AllControls(box).OfType(Of Button)().First(Function(b) {"OK", "Save", "Open"}.Contains(b.Text)).PerformClick()
                End Sub
     End Function
 
