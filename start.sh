@@ -1,6 +1,6 @@
 #!/usr/bin/env bash
 # Starts the sensor's stand-in on a pseudo-terminal pair and the configurator against it, under the
-# pty shim and the Russian culture. Usage: ./start.sh [IMAGE.sav] [serial=N hw=N proto=N fw=N cfg=N mv=N]
+# pty shim and the Russian culture. Usage: ./start.sh [IMAGE.sav] [serial=N] [hw=N] [proto=N] [fw=N] [cfg=N] [loader=N] [mv=N]
 # While it runs, a number typed here and Enter sets the stand-in's input voltage in mV.
 # The program's end of the pair is /tmp/ttyDPS485 (Настройки -> Настройка порта, the first time).
 set -e

@@ -1,16 +1,23 @@
 ' Stand-in for the DPS 485 pressure sensor (a device, not rebuilt here). It answers the program's
 ' serial protocol (shared protocol note) on one end of a pseudo-terminal pair, from a 3073-byte
 ' flash image in the program's .sav format, a serial number, four versions and an input voltage.
-' Erases and writes change the image and are written back to the image file at once.
+' Erases and writes change the image and are written back to the image file at once. After a reset,
+' a 5A byte starts its boot loader, which takes a firmware file record by record (written beside the
+' image as IMAGE.cod) and then reports the file's firmware version.
 Public Class Device
     Public ReadOnly Image(3072) As Byte
     Public ImagePath As String
     Public SerialNumber As Integer = 1
-    Public Hardware, Protocol, Firmware, Config As Byte
+    Public Hardware, Protocol, Firmware, Config, LoaderVersion As Byte
     Public InputMillivolts As Integer = 100
     Public SupplyMillivolts As Integer = 3300
     Private ReadOnly port As Stream
+    ''' <summary>A sensor that stops answering, as when it is unplugged.</summary>
+    Public Silent As Boolean
     Private ReadOnly rx As New List(Of Byte)
+    Private afterReset, inLoader As Boolean
+    ''' <summary>The firmware records taken since the loader was told to load; Nothing before.</summary>
+    Private records As List(Of Byte)
 
     Public Sub New(portPath As String, imagePath As String)
         port = New FileStream(portPath, FileMode.Open, FileAccess.ReadWrite, FileShare.ReadWrite, 1)
@@ -58,6 +65,14 @@ Public Class Device
 
     Private Sub TakeFrames()
         Do
+            If inLoader Then
+                If TakeLoaderBytes() Then Continue Do
+                Exit Do
+            End If
+            If afterReset AndAlso rx.Count > 0 AndAlso rx(0) = &H5A Then
+                inLoader = True
+                Continue Do
+            End If
             While rx.Count > 0 AndAlso rx(0) <> &H44
                 rx.RemoveAt(0)
             End While
@@ -70,9 +85,44 @@ Public Class Device
             End If
             Dim payload = rx.GetRange(2, length).ToArray()
             rx.RemoveRange(0, length + 3)
+            afterReset = payload(0) = &HFF
             Answer(payload)
         Loop
     End Sub
+
+    ''' <summary>Takes one step of the boot loader; False when it needs more bytes.</summary>
+    Private Function TakeLoaderBytes() As Boolean
+        If rx.Count = 0 Then Return False
+        If records IsNot Nothing Then
+            If rx.Count < rx(0) + 5 Then Return False
+            Dim record = rx.GetRange(0, rx(0) + 5)
+            rx.RemoveRange(0, record.Count)
+            records.AddRange(record)
+            Reply(&H3A)
+            If record(0) = 0 Then
+                Firmware = record(record.Count - 2)
+                If ImagePath <> "" Then File.WriteAllBytes(ImagePath & ".cod", records.ToArray())
+                records = Nothing
+                inLoader = False
+            End If
+        ElseIf rx(0) = &H5A Then
+            rx.RemoveAt(0)
+            Reply(&H1D, Hardware, LoaderVersion, &HA6)
+        ElseIf rx(0) = &H38 Then
+            rx.RemoveAt(0)
+            inLoader = False
+        ElseIf rx(0) <> &H67 Then
+            rx.RemoveAt(0)
+        ElseIf rx.Count >= 4 Then
+            If rx(3) = &H37 Then Erase1024(1024)
+            rx.RemoveRange(0, 4)
+            records = New List(Of Byte)
+            Reply(&H63, &H3A)
+        Else
+            Return False
+        End If
+        Return True
+    End Function
 
     Private Sub Answer(p As Byte())
         Select Case p(0)
@@ -125,7 +175,12 @@ Public Class Device
             frame.Add(CByte(b))
         Next
         frame.Add(Crc(frame, frame.Count))
-        port.Write(frame.ToArray(), 0, frame.Count)
+        Reply(frame.ToArray())
+    End Sub
+
+    Private Sub Reply(ParamArray bytes As Byte())
+        If Silent Then Return
+        port.Write(bytes, 0, bytes.Length)
         port.Flush()
     End Sub
 

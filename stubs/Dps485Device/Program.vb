@@ -1,5 +1,5 @@
 ' Console start of the sensor stand-in:
-'   mono Dps485Device.exe PORT [IMAGE.sav] [serial=N] [hw=N] [proto=N] [fw=N] [cfg=N] [mv=N]
+'   mono Dps485Device.exe PORT [IMAGE.sav] [serial=N] [hw=N] [proto=N] [fw=N] [cfg=N] [loader=N] [mv=N]
 ' PORT is the stand-in's end of a pty pair; each line on standard input sets the input voltage in mV.
 ' It serves until the pty pair closes.
 Module Program
@@ -14,6 +14,7 @@ Module Program
                 Case "proto" : device.Protocol = CByte(kv(1))
                 Case "fw" : device.Firmware = CByte(kv(1))
                 Case "cfg" : device.Config = CByte(kv(1))
+                Case "loader" : device.LoaderVersion = CByte(kv(1))
                 Case "mv" : device.InputMillivolts = CInt(kv(1))
             End Select
         Next

@@ -34,7 +34,7 @@ Friend Class Harness
             socat = Process.Start(New ProcessStartInfo("socat", $"pty,raw,echo=0,link={port} pty,raw,echo=0,link={port}dev") With {.UseShellExecute = False})
             WaitFor(Function() File.Exists(port) And File.Exists(port & "dev"))
             File.WriteAllBytes(ImagePath, image)
-            Device = New Dps485Device.Device(port & "dev", ImagePath) With {.SerialNumber = 4711, .Hardware = 5, .Protocol = 2, .Firmware = 7, .Config = 3}
+            Device = New Dps485Device.Device(port & "dev", ImagePath) With {.SerialNumber = 4711, .Hardware = 5, .Protocol = 2, .Firmware = 7, .Config = 3, .LoaderVersion = 2}
             Dim server As New Thread(AddressOf Device.Run) With {.IsBackground = True}
             server.Start()
         End If
