@@ -90,6 +90,12 @@ Friend Class Harness
         button.PerformClick()
     End Sub
 
+    ''' <summary>Sets the stand-in's input voltage and waits until the Taring tab shows it.</summary>
+    Public Sub SetInput(mv As Integer)
+        Device.InputMillivolts = mv
+        WaitFor(Function() Form.Label9.Text = $"Напряжение, мВ: {mv}")
+    End Sub
+
     ''' <summary>Queues the answers for the next dialogs; a dialog with none left is closed.</summary>
     Public Sub Answer(ParamArray actions As Action(Of Form)())
         For Each a In actions

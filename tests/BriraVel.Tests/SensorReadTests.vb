@@ -74,11 +74,9 @@ Public Class SensorReadTests
     Sub LiveReadingsFollowTheInputVoltage()
         Using h As New Harness(KnownImage())
             h.WaitForRead()
-            h.Device.InputMillivolts = 900
-            h.WaitFor(Function() h.Form.Label9.Text = "Напряжение, мВ: 900")
+            h.SetInput(900)
             Assert.Equal("Давление, кПа: 155", h.Form.Label1.Text)
-            h.Device.InputMillivolts = 1200
-            h.WaitFor(Function() h.Form.Label9.Text = "Напряжение, мВ: 1200")
+            h.SetInput(1200)
             Assert.Equal("Давление, кПа: 222", h.Form.Label1.Text)
         End Using
     End Sub
@@ -124,12 +122,10 @@ Public Class SensorReadTests
     Sub OffsetIs200LessTheInputVoltage()
         Using h As New Harness(KnownImage())
             h.WaitForRead()
-            h.Device.InputMillivolts = 150
-            h.WaitFor(Function() h.Form.Label9.Text = "Напряжение, мВ: 150")
+            h.SetInput(150)
             h.Click(h.Form.btOffset)
             Assert.Equal("50", h.Form.tbOffset.Text)
-            h.Device.InputMillivolts = 250
-            h.WaitFor(Function() h.Form.Label9.Text = "Напряжение, мВ: 250")
+            h.SetInput(250)
             h.Click(h.Form.btOffset)
             Assert.Equal("-50", h.Form.tbOffset.Text)
         End Using

@@ -24,8 +24,7 @@ Public Class TaringTableTests
             h.Form.RadioButton3.Checked = True
             h.Form.ComboBox1.Text = "2000"
             For Each mv In {1000, 1500}
-                h.Device.InputMillivolts = mv
-                h.WaitFor(Function() h.Form.Label9.Text = $"Напряжение, мВ: {mv}")
+                h.SetInput(mv)
                 h.Click(h.Form.btnAddZapis)
             Next
             Assert.Equal({"1 1000 0", "2 1500 2000"}, SensorReadTests.Rows(h.Form, h.Form.RadioButton3))
