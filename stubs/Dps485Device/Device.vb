@@ -51,7 +51,7 @@ Public Class Device
         Loop
     End Sub
 
-    Public Shared Function Crc(data As IList(Of Byte), count As Integer) As Byte
+    Private Shared Function Crc(data As IList(Of Byte), count As Integer) As Byte
         Dim c As Byte = 0
         For j = 0 To count - 1
             Dim b = data(j)
