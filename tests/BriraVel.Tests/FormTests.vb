@@ -28,7 +28,7 @@ Public Class FormTests
             Assert.Equal("Данные загружены", h.Form.tsslbLoadInd.Text)
             Assert.Equal("8", h.Form.cbAdrrDUT.Text)
             Assert.False(h.Form.chbExt.Checked)
-            Assert.Equal({"1 200 0", "2 300 300"}, SensorReadTests.Rows(h.Form, h.Form.RadioButton3))
+            Assert.Equal({"1 200 0", "2 300 300"}, SensorReadTests.Rows(h, h.Form.RadioButton3))
 
             File.WriteAllBytes(typed, New Byte(999) {})
             h.Answer(Harness.Type(typed))

@@ -90,6 +90,12 @@ Friend Class Harness
         button.PerformClick()
     End Sub
 
+    ''' <summary>Chooses a table with its radio button, as a user does, and returns the table shown.</summary>
+    Public Function Table(button As RadioButton) As DataTable
+        button.Checked = True
+        Return CType(Form.DataGridView1.DataSource, DataTable)
+    End Function
+
     ''' <summary>Sets the stand-in's input voltage and waits until the Taring tab shows it.</summary>
     Public Sub SetInput(mv As Integer)
         Device.InputMillivolts = mv

@@ -28,9 +28,8 @@ Public Class SensorReadTests
         Next
     End Sub
 
-    Friend Shared Function Rows(form As Global.BriraVel.BriraVel, table As RadioButton) As String()
-        table.Checked = True
-        Return CType(form.DataGridView1.DataSource, DataTable).Rows.Cast(Of DataRow)().
+    Friend Shared Function Rows(h As Harness, table As RadioButton) As String()
+        Return h.Table(table).Rows.Cast(Of DataRow)().
             Select(Function(r) String.Join(" ", r.ItemArray)).ToArray()
     End Function
 
@@ -64,9 +63,9 @@ Public Class SensorReadTests
             Assert.True(h.Form.cbIgnorDUT.Checked)
             Assert.True(h.Form.chbExt.Checked)
             Assert.Equal({"11", "-", "13"}, {h.Form.cbAdr11.Text, h.Form.cbAdr12.Text, h.Form.cbAdr13.Text})
-            Assert.Equal({"1 1000 0", "2 2000 500", "3 3000 250"}, Rows(h.Form, h.Form.RadioButton1))
-            Assert.Equal({"1 500 0", "2 1500 2000"}, Rows(h.Form, h.Form.RadioButton2))
-            Assert.Empty(Rows(h.Form, h.Form.RadioButton3))
+            Assert.Equal({"1 1000 0", "2 2000 500", "3 3000 250"}, Rows(h, h.Form.RadioButton1))
+            Assert.Equal({"1 500 0", "2 1500 2000"}, Rows(h, h.Form.RadioButton2))
+            Assert.Empty(Rows(h, h.Form.RadioButton3))
         End Using
     End Sub
 

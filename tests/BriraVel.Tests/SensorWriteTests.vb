@@ -1,12 +1,6 @@
 ''' <summary>The jobs that write the sensor, against its stand-in; each reads the stand-in's image file afterwards.</summary>
 Public Class SensorWriteTests
 
-    Private Shared Function Table(h As Harness, index As Integer) As DataTable
-        Dim buttons = {h.Form.RadioButton1, h.Form.RadioButton2, h.Form.RadioButton3}
-        buttons(index).Checked = True
-        Return CType(h.Form.DataGridView1.DataSource, DataTable)
-    End Function
-
     ''' <summary>Clicks the save button, then waits for the write and the read that follows it.</summary>
     Private Shared Sub SaveAndReread(h As Harness, button As Button)
         h.Click(button)
@@ -41,7 +35,7 @@ Public Class SensorWriteTests
     Sub SavesTheTablesAsNodeTablesAndShowsTheirRowsAfterTheReread()
         Using h As New Harness(SensorReadTests.KnownImage())
             h.WaitForRead()
-            Dim third = Table(h, 2)
+            Dim third = h.Table(h.Form.RadioButton3)
             For Each row In {({1, 100, 0}), ({2, 200, 50}), ({3, 300, 50}), ({4, 400, 100})}
                 third.Rows.Add(row(0), row(1), row(2))
             Next
@@ -49,9 +43,9 @@ Public Class SensorWriteTests
             Dim image = File.ReadAllBytes(h.ImagePath)
             Dim nodes = Enumerable.Range(0, 5).Select(Function(i) $"{BitConverter.ToUInt32(image, &HAA0 + 8 * i)} {BitConverter.ToSingle(image, &HAA4 + 8 * i)}")
             Assert.Equal({"99 0", "100 0", "300 0,5", "400 1", "404 1000000"}, nodes)
-            Assert.Equal({"1 1000 0", "2 2000 500", "3 3000 250"}, SensorReadTests.Rows(h.Form, h.Form.RadioButton1))
-            Assert.Equal({"1 500 0", "2 1500 2000"}, SensorReadTests.Rows(h.Form, h.Form.RadioButton2))
-            Assert.Equal({"1 100 0", "2 300 100", "3 400 100"}, SensorReadTests.Rows(h.Form, h.Form.RadioButton3))
+            Assert.Equal({"1 1000 0", "2 2000 500", "3 3000 250"}, SensorReadTests.Rows(h, h.Form.RadioButton1))
+            Assert.Equal({"1 500 0", "2 1500 2000"}, SensorReadTests.Rows(h, h.Form.RadioButton2))
+            Assert.Equal({"1 100 0", "2 300 100", "3 400 100"}, SensorReadTests.Rows(h, h.Form.RadioButton3))
         End Using
     End Sub
 
@@ -59,7 +53,7 @@ Public Class SensorWriteTests
     Sub EachTableRuleGivesItsMessageAndSendsNothing()
         Using h As New Harness(SensorReadTests.KnownImage())
             h.WaitForRead()
-            Dim first = Table(h, 0)
+            Dim first = h.Table(h.Form.RadioButton1)
             Dim cases As New Dictionary(Of String, Action) From {
                 {"Нагрузка в первой строке должна быть равен 0", Sub() first.Rows(0)(2) = 5},
                 {"Объем во второй и далее строках не должен быть равен 0 или отрицательный.", Sub() first.Rows(2)(2) = 0},
