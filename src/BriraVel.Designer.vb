@@ -747,6 +747,9 @@ Partial Class BriraVel
         '
         'DataGridView1
         '
+        ' No new row: records are added with btnAddZapis, since Mono's grid keeps an untouched new
+        ' row as a blank record once another row is clicked, and may then fail in OnCellLeave.
+        Me.DataGridView1.AllowUserToAddRows = False
         Me.DataGridView1.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.Fill
         Me.DataGridView1.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.DataGridView1.Location = New System.Drawing.Point(152, 57)

@@ -1,13 +1,6 @@
 ''' <summary>The taring tables on the form and their .sat files.</summary>
 Public Class TaringTableTests
 
-    ''' <summary>Mono's grid, unlike .NET's, keeps its untouched new row as a blank record once another
-    ''' row is made current, so the tests that pick a row run without it.</summary>
-    Private Shared Function WithoutNewRow(h As Harness) As Harness
-        h.Form.DataGridView1.AllowUserToAddRows = False
-        Return h
-    End Function
-
     Private Shared Sub MakeCurrent(h As Harness, row As Integer)
         h.Form.TabControl1.SelectedTab = h.Form.TabPage3
         h.Form.DataGridView1.CurrentCell = h.Form.DataGridView1.Rows(row).Cells(1)
@@ -15,7 +8,7 @@ Public Class TaringTableTests
 
     <Fact>
     Sub AddsReadingsDeletesAfterYesAndWorksOnTheChosenTable()
-        Using h = WithoutNewRow(New Harness(SensorReadTests.KnownImage()))
+        Using h As New Harness(SensorReadTests.KnownImage())
             h.WaitForRead()
             h.Form.RadioButton3.Checked = True
             h.Form.ComboBox1.Text = "2000"
@@ -45,7 +38,7 @@ Public Class TaringTableTests
 
     <Fact>
     Sub MovesTheCurrentRecordUpAndDownButNotPastTheEnds()
-        Using h = WithoutNewRow(New Harness(SensorReadTests.KnownImage()))
+        Using h As New Harness(SensorReadTests.KnownImage())
             h.WaitForRead()
             h.Form.RadioButton1.Checked = True
             MakeCurrent(h, 1)
