@@ -50,12 +50,12 @@ Partial Public Class BriraVel
         Buff(0) = bufferFlash(1124)
         Buff(1) = bufferFlash(1125)
 
-        cbUpPorog.Text = Format(BitConverter.ToInt16(Buff, 0), "0")
+        cbUpPorog.Text = Format(BitConverter.ToUInt16(Buff, 0), "0")
 
         Buff(0) = bufferFlash(1126)
         Buff(1) = bufferFlash(1127)
 
-        cbLowPorog.Text = Format(BitConverter.ToInt16(Buff, 0), "0")
+        cbLowPorog.Text = Format(BitConverter.ToUInt16(Buff, 0), "0")
 
 
         Buff(0) = bufferFlash(1116)

@@ -332,10 +332,11 @@ s1:
             Exit Sub
         End If
         Try
-            ' The loaded array replaces bufferFlashFile wholesale and takes the file's length. A
-            ' failure while reading or parsing shows the not-loaded status.
-            bufferFlashFile = My.Computer.FileSystem.ReadAllBytes(bufFileName)
-            sRazborFlash(bufferFlashFile)
+            ' The loaded array replaces bufferFlashFile only once sRazborFlash has taken it apart. A
+            ' failure while reading or parsing shows the not-loaded status and keeps bufferFlashFile.
+            Dim bufFile() As Byte = My.Computer.FileSystem.ReadAllBytes(bufFileName)
+            sRazborFlash(bufFile)
+            bufferFlashFile = bufFile
             If (tsmRus.Checked) Then
                 tsslbLoadInd.Text = "Данные загружены"
             End If

@@ -29,11 +29,6 @@ Public Class FormTests
             Assert.Equal("8", h.Form.cbAdrrDUT.Text)
             Assert.False(h.Form.chbExt.Checked)
             Assert.Equal({"1 200 0", "2 300 300"}, SensorReadTests.Rows(h, h.Form.RadioButton3))
-
-            File.WriteAllBytes(typed, New Byte(999) {})
-            h.Answer(Harness.Type(typed))
-            h.Form.tsmiLoadKonfFromFile.PerformClick()
-            Assert.Equal("Ошибка! Данные не загружены!", h.Form.tsslbLoadInd.Text)
         End Using
     End Sub
 

@@ -90,7 +90,7 @@ Public Class SensorWriteTests
     End Sub
 
     <Fact>
-    Sub FactorySettingsEraseTheSettingsAfterYesOnly()
+    Sub FactorySettingsEraseTheSettingsAfterYesOnlyAndASaveWritesTheErasedThresholdsBack()
         Using h As New Harness(SensorReadTests.KnownImage())
             h.WaitForRead()
             h.Answer(Harness.Press("No"))
@@ -106,6 +106,27 @@ Public Class SensorWriteTests
             Assert.All(File.ReadAllBytes(h.ImagePath).Skip(1024).Take(1024), Sub(b) Assert.Equal(&HFF, b))
             Assert.Equal("255", h.Form.cbAdrrDUT.Text)
             Assert.Equal("Дата калибровки: 255.255.65535", h.Form.lbDateKalibr.Text)
+
+            SaveAndReread(h, h.Form.btnKonfig)
+            Dim image = File.ReadAllBytes(h.ImagePath)
+            Assert.All(image.Skip(1124).Take(4), Sub(b) Assert.Equal(&HFF, b))
+            Assert.Equal({Today.Day, Today.Month}, {CInt(image(1076)), image(1077)})
+        End Using
+    End Sub
+
+    <Fact>
+    Sub AShortSavIsNotLoadedAndTheNextConfigurationSaveWritesTheFormsValues()
+        Using h As New Harness(SensorReadTests.KnownImage())
+            h.WaitForRead()
+            Dim shortSav = Path.Combine(h.Folder, "short.sav")
+            File.WriteAllBytes(shortSav, New Byte(99) {})
+            h.Answer(Harness.Type(shortSav))
+            h.Form.tsmiLoadKonfFromFile.PerformClick()
+            Assert.Equal("Ошибка! Данные не загружены!", h.Form.tsslbLoadInd.Text)
+            SaveAndReread(h, h.Form.btnKonfig)
+            Dim image = File.ReadAllBytes(h.ImagePath)
+            Assert.Equal(5, image(1046))
+            Assert.Equal({Today.Day, Today.Month}, {CInt(image(1076)), image(1077)})
         End Using
     End Sub
 End Class
