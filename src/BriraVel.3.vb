@@ -22,7 +22,7 @@ Partial Public Class BriraVel
             cbTerm485.Checked = False
         End If
 
-        If (bufferFlash(1039) And &H8) Then
+        If (bufferFlash(1037) And &H8) Then
             cbUp485.Checked = True
         Else
             cbUp485.Checked = False

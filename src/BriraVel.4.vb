@@ -44,11 +44,9 @@ Partial Public Class BriraVel
         End If
 
         If cbUp485.Checked = True Then
-            ' The pull-up flag is bit 3 of byte 1039, a different byte from the terminator bit in
-            ' 1037.
-            bufferFlashFile(1039) = bufferFlashFile(1039) Or &H8
+            bufferFlashFile(1037) = bufferFlashFile(1037) Or &H8
         Else
-            bufferFlashFile(1039) = bufferFlashFile(1039) And &HF7
+            bufferFlashFile(1037) = bufferFlashFile(1037) And &HF7
         End If
 
         'верхний порог АЦП

@@ -5,7 +5,7 @@ Public Class SensorReadTests
     Friend Shared Function KnownImage() As Byte()
         Dim image = Harness.ErasedImage()
         image(1026) = 2 : image(1027) = 0
-        image(1037) = &H80 : image(1038) = &H4 : image(1039) = &H0
+        image(1037) = &H80 : image(1038) = &H4 : image(1039) = &H8
         image(1046) = 5
         BitConverter.GetBytes(19200UI).CopyTo(image, 1048)
         image(1076) = 3 : image(1077) = 4 : BitConverter.GetBytes(CShort(2025)).CopyTo(image, 1078)
