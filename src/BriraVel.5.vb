@@ -35,20 +35,20 @@ Partial Public Class BriraVel
             ' same characters. Each row is written as three space-separated values, and each table
             ' ends with a blank line. The loader relies on that blank line to move to the next
             ' table.
-            Dim writer As New IO.StreamWriter(sFile, False, System.Text.Encoding.GetEncoding(1251))
-            ' записываем строку в файл
-            DataGridView1.EndEdit()
-            'сначала записываем данные  по воздуху затем по машинному маслу потом по испаряющейся жидкости
-            For cc = 0 To 2
-                For rr = 0 To DTDate(cc).Rows.Count - 1
-                    writer.Write(DTDate(cc).Rows(rr).Item(0).ToString + " ")
-                    writer.Write(DTDate(cc).Rows(rr).Item(1).ToString + " ")
-                    writer.Write(DTDate(cc).Rows(rr).Item(2).ToString + vbCrLf)
+            Using writer As New IO.StreamWriter(sFile, False, System.Text.Encoding.GetEncoding(1251))
+                ' записываем строку в файл
+                DataGridView1.EndEdit()
+                'сначала записываем данные  по воздуху затем по машинному маслу потом по испаряющейся жидкости
+                For cc = 0 To 2
+                    For rr = 0 To DTDate(cc).Rows.Count - 1
+                        writer.Write(DTDate(cc).Rows(rr).Item(0).ToString + " ")
+                        writer.Write(DTDate(cc).Rows(rr).Item(1).ToString + " ")
+                        writer.Write(DTDate(cc).Rows(rr).Item(2).ToString + vbCrLf)
+                    Next
+                    writer.Write(vbCrLf)
                 Next
-                writer.Write(vbCrLf)
-            Next
             ' закрываем поток
-            writer.Close()
+            End Using
             ' If neither language item is checked, the status text stays unchanged.
             If tsmRus.Checked Then
                 tsslbLoadInd.Text = "Данные сохранены"
@@ -80,47 +80,48 @@ Partial Public Class BriraVel
             Exit Sub
         End If
         Try
-            Dim sr As New IO.StreamReader(sFile, System.Text.Encoding.GetEncoding(1251))
-            Dim mas() As String
-            Dim ii As Integer
-            Dim iRow As Integer
+            Using sr As New IO.StreamReader(sFile, System.Text.Encoding.GetEncoding(1251))
+                Dim mas() As String
+                Dim ii As Integer
+                Dim iRow As Integer
 
 
-            s = sr.ReadLine()
-            For ii = 0 To 2
-                ' Each table is cleared before its block is parsed, so a load that fails midway
-                ' does not restore the previous contents.
-                DTDate(ii).Clear()
-                ' A block ends at a blank line or at end of file, because ReadLine returning
-                ' Nothing compares equal to "". A missing block therefore leaves that table
-                ' cleared and empty.
-                While s <> ""
-                    DTDate(ii).Rows.Add()
-                    mas = s.Split(New Char() {" "c, vbTab(0)})
-                    iRow = 0
-                    ' The column index advances even for empty tokens, so "1  2" puts 2 into the
-                    ' third column. A row with more tokens than columns throws, which leaves
-                    ' earlier tables loaded and the current one partly filled.
-                    For Each str As String In mas
-                        If str.Trim <> "" Then
-                            DTDate(ii).Rows.Item(DTDate(ii).Rows.Count - 1).Item(iRow) = str
+                s = sr.ReadLine()
+                For ii = 0 To 2
+                    ' Each table is cleared before its block is parsed, so a load that fails midway
+                    ' does not restore the previous contents.
+                    DTDate(ii).Clear()
+                    ' A block ends at a blank line or at end of file, because ReadLine returning
+                    ' Nothing compares equal to "". A missing block therefore leaves that table
+                    ' cleared and empty.
+                    While s <> ""
+                        DTDate(ii).Rows.Add()
+                        mas = s.Split(New Char() {" "c, vbTab(0)})
+                        iRow = 0
+                        ' The column index advances even for empty tokens, so "1  2" puts 2 into the
+                        ' third column. A row with more tokens than columns throws, which leaves
+                        ' earlier tables loaded and the current one partly filled.
+                        For Each str As String In mas
+                            If str.Trim <> "" Then
+                                DTDate(ii).Rows.Item(DTDate(ii).Rows.Count - 1).Item(iRow) = str
+                            End If
+                            iRow += 1
+                        Next
+                        s = sr.ReadLine()
+                    End While
+                    If ii <> 2 Then
+                        s = sr.ReadLine()
+                    Else
+                        sr.Close()
+                        If tsmRus.Checked Then
+                            tsslbLoadInd.Text = "Данные загружены"
                         End If
-                        iRow += 1
-                    Next
-                    s = sr.ReadLine()
-                End While
-                If ii <> 2 Then
-                    s = sr.ReadLine()
-                Else
-                    sr.Close()
-                    If tsmRus.Checked Then
-                        tsslbLoadInd.Text = "Данные загружены"
+                        If tsmEng.Checked Then
+                            tsslbLoadInd.Text = "Data is loaded"
+                        End If
                     End If
-                    If tsmEng.Checked Then
-                        tsslbLoadInd.Text = "Data is loaded"
-                    End If
-                End If
-            Next
+                Next
+            End Using
         Catch ex As Exception
             If tsmRus.Checked Then
                 tsslbLoadInd.Text = "Ошибка! Данные не загружены!"
