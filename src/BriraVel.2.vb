@@ -235,7 +235,12 @@ Partial Public Class BriraVel
                     Try
                         sRazborFlash(bufferFlash)
                     Catch ex As Exception
-
+                        If tsmRus.Checked = True Then 'Russian selected
+                            tsslbLoadInd.Text() = "Ошибка! Данные не загружены!"
+                        End If
+                        If tsmEng.Checked = True Then 'English selected
+                            tsslbLoadInd.Text() = "Error! Data is not loaded!"
+                        End If
                     End Try
                 Else
                     sReadFlash(iPage, 32)

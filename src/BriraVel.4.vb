@@ -359,6 +359,12 @@ s1:
             Try
                 buffFileCOD = My.Computer.FileSystem.ReadAllBytes(OpenFileDialog1.FileName)
             Catch ex As Exception
+                If (tsmRus.Checked) Then
+                    tsslbLoadInd.Text = "Ошибка! Данные не загружены!"
+                End If
+                If (tsmEng.Checked) Then
+                    tsslbLoadInd.Text = "Error! Data is not loaded!"
+                End If
                 Exit Sub
             End Try
         Else
