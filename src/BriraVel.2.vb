@@ -377,7 +377,6 @@ Partial Public Class BriraVel
                         bufferTX(0) = &H5A
                         SerialPort1.Write(bufferTX, 0, 1)
                         bufferRX(0) = 0
-                        iError = 0
                     End If
                     iError += 1
                     If iError > 300 Then
