@@ -1,5 +1,4 @@
 Imports System.IO.Ports
-Imports Steema.TeeChart.Tools
 
 Partial Public Class BriraVel
     Inherits System.Windows.Forms.Form

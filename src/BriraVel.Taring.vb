@@ -1,12 +1,4 @@
-Imports System.Math
 Imports System.IO.Ports
-Imports System.Threading
-Imports System.ComponentModel
-Imports System.Text
-Imports System.DBNull
-Imports System.Data.SqlClient
-Imports System.Globalization.CultureInfo
-Imports System.Text.Encoding
 
 
 Partial Public Class BriraVel
