@@ -273,8 +273,6 @@ Partial Public Class BriraVel
                     End If
 
                 Else
-                    u32Password = u32Password
-
                     SerialPort1.DiscardInBuffer()
                     sDostupDOUT(5)
                     If tsmRus.Checked = True Then 'Russian selected
