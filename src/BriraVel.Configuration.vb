@@ -389,8 +389,7 @@ s1:
 
     Private Sub btnReload_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnReload.Click
         iFaza = 10
-        ' &H186A0 is 100000.
-        iPage = &H186A0
+        iPage = 100000
         iKontrolAdresa = 0
         tbInfo.Text = ""
     End Sub
@@ -483,7 +482,7 @@ s1:
             Timer1.Enabled = True
             Timer2.Enabled = True
         End If
-        iPage = &H186A0
+        iPage = 100000
         iKontrolAdresa = 0
     End Sub
 
@@ -500,7 +499,7 @@ s1:
             Timer1.Enabled = True
             Timer2.Enabled = True
         End If
-        iPage = &H186A0
+        iPage = 100000
         iKontrolAdresa = 0
     End Sub
 #End Region

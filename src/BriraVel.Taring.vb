@@ -132,7 +132,7 @@ Partial Public Class BriraVel
         iFaza = 10
         Timer1.Interval = 100
 
-        iPage = &H186A0
+        iPage = 100000
         iKontrolAdresa = 0
 
         tbInfo.Text = ""
