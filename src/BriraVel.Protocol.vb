@@ -102,10 +102,10 @@ Partial Public Class BriraVel
 
         If tsmRus.Checked = True Then
             ' The year is two bytes, low first: bytes 5 and 1 give 5 + 1*256 = 261.
-            lbDateKalibr.Text = "Дата калибровки: " & bufferFlash(1076) & "." & bufferFlash(1077) & "." & CDec(bufferFlash(1078)) + CDec(bufferFlash(1079)) * 256
+            lbDateKalibr.Text = "Дата калибровки: " & bufferFlash(1076) & "." & bufferFlash(1077) & "." & bufferFlash(1078) + bufferFlash(1079) * 256
         End If
         If tsmEng.Checked = True Then
-            lbDateKalibr.Text = "Calibration Date: " & bufferFlash(1076) & "." & bufferFlash(1077) & "." & CDec(bufferFlash(1078)) + CDec(bufferFlash(1079)) * 256
+            lbDateKalibr.Text = "Calibration Date: " & bufferFlash(1076) & "." & bufferFlash(1077) & "." & bufferFlash(1078) + bufferFlash(1079) * 256
         End If
 
 

@@ -178,8 +178,8 @@ Partial Public Class BriraVel
                 ' 0, 1 and 2 to match the DTDate indices. Unchecking the others fires this handler
                 ' again, but it exits at the Checked test.
                 If RB1.TabIndex = RB.TabIndex Then
-                    uiSelTable = CType(RB.TabIndex, UInt32)
-                    DataGridView1.DataSource = DTDate(CInt(uiSelTable))
+                    uiSelTable = RB.TabIndex
+                    DataGridView1.DataSource = DTDate(uiSelTable)
                 Else
                     RB1.Checked = False
                 End If
