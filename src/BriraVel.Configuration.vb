@@ -171,7 +171,6 @@ Partial Public Class BriraVel
     End Sub
 
     Public Sub sRaschetTablic()
-        Dim sum As Decimal = 0
         Dim i As Integer
         Dim ui As UInteger
         Dim f As Single
@@ -240,7 +239,6 @@ Partial Public Class BriraVel
                     End If
                     ui = DTDate(i).Rows(j).Item(1)
                     DTKoefFile.Rows(DTKoefFile.Rows.Count - 1).Item(1) = ui
-                    sum = sum + DTDate(i).Rows(j).Item(2)
                 Next j
                 'добавляем резервный узел
                 DTKoefFile.Rows.Add()
@@ -404,8 +402,7 @@ s1:
 
     Private Sub btnExchange_Click(ByVal sender As Object, ByVal e As EventArgs)
         ' uiExchange toggles the grid between the computed node table and the source tables.
-        Dim fl As Boolean = uiExchange = 0
-        If (fl = True) Then
+        If uiExchange = 0 Then
             'таблицы Тарировки
             DataGridView1.DataSource = DTKoefFile
             uiExchange = 1

@@ -125,7 +125,6 @@ Partial Public Class BriraVel
             ' table 2.
             DTKoef.Clear()
             DTDate(x).Clear()
-            Dim S As Single = 0
             ' Three tables of 0x150 bytes start at 0x800, each with 42 records of 8 bytes. A
             ' record is a UInt32 reading at +0 and a Single coefficient at +4, both low byte
             ' first. Table 2 ends at 0xBEF, inside the 0xC00 buffer.
@@ -161,7 +160,6 @@ Partial Public Class BriraVel
                         DTDate(x).Rows(DTDate(x).Rows.Count - 1).Item(0) = DTDate(x).Rows.Count.ToString
                         DTDate(x).Rows(DTDate(x).Rows.Count - 1).Item(1) = BitConverter.ToUInt32(Buff, 0)
                         DTDate(x).Rows(DTDate(x).Rows.Count - 1).Item(2) = (DTKoef.Rows(DTKoef.Rows.Count - 1).Item(1) - DTKoef.Rows(DTKoef.Rows.Count - 2).Item(1)) * sha
-                        S += (DTKoef.Rows(DTKoef.Rows.Count - 1).Item(1) - DTKoef.Rows(DTKoef.Rows.Count - 2).Item(1)) * sha
                     End If
                 End If
             Next
@@ -343,11 +341,10 @@ Partial Public Class BriraVel
 
     Public Sub sDelBuffRXByte(ByVal iKolDelByte As Integer)
         Dim x, iKolNaprav As Integer
-        x = iKolDelByte + 1
         iKolNaprav = bufferRX(0)
         ' Moves bytes iKolDelByte+1..count down to index 1 and lowers the count. Example: with a
         ' count of 6, deleting 2 moves bytes 3..6 to 1..4 and the count becomes 4.
-        For x = x To iKolNaprav
+        For x = iKolDelByte + 1 To iKolNaprav
             bufferRX(x - iKolDelByte) = bufferRX(x)
         Next
         bufferRX(0) = bufferRX(0) - iKolDelByte
@@ -364,8 +361,6 @@ Partial Public Class BriraVel
                 ' parsing still runs on what is already buffered.
                 iPointRX = SerialPort1.Read(bufferRX, bufferRX(0) + 1, 64)  'Флаг перемещения приема
                 bufferRX(0) += iPointRX     'Количество байт в буфере приема
-                If iFaza = 100 Then
-                End If
             End If
         Catch ex As Exception
         End Try
