@@ -396,7 +396,7 @@ s1:
     Private Sub btnClearLine_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnClearLine.Click
     End Sub
 
-    Private Sub btnExcelLog_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button1.Click
+    Private Sub btnExcelLog_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnExcelLog.Click
 
     End Sub
 

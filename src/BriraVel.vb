@@ -71,7 +71,7 @@ Partial Public Class BriraVel
     Friend WithEvents RadioButton2 As System.Windows.Forms.RadioButton
     Friend WithEvents RadioButton1 As System.Windows.Forms.RadioButton
     Friend WithEvents Line2 As Steema.TeeChart.Styles.Line
-    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents btnExcelLog As System.Windows.Forms.Button
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents btOffset As System.Windows.Forms.Button
     Friend WithEvents tbOffset As System.Windows.Forms.TextBox
