@@ -517,9 +517,9 @@ s1:
         tsmEng.Text = "English"
         tsmRus.Text = "Русский"
 
-        ОПрограммеToolStripMenuItem.Text = "Справка"
-        ВерсияToolStripMenuItem.Text = "Просмотр справки"
-        СправкаToolStripMenuItem.Text = "О программе"
+        СправкаToolStripMenuItem.Text = "Справка"
+        ПросмотрСправкиToolStripMenuItem.Text = "Просмотр справки"
+        ОПрограммеToolStripMenuItem.Text = "О программе"
 
         '1 вкладка
         lbTipPrib.Text = "Тип прибора: "
@@ -593,9 +593,9 @@ s1:
         tsmEng.Text = "English"
         tsmRus.Text = "Русский"
 
-        ОПрограммеToolStripMenuItem.Text = "Help"
-        ВерсияToolStripMenuItem.Text = "View Help"
-        СправкаToolStripMenuItem.Text = "About"
+        СправкаToolStripMenuItem.Text = "Help"
+        ПросмотрСправкиToolStripMenuItem.Text = "View Help"
+        ОПрограммеToolStripMenuItem.Text = "About"
 
         '1 вкладка
         lbTipPrib.Text = "Device Type: "

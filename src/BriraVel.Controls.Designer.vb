@@ -20,15 +20,15 @@ Partial Class BriraVel
     Friend WithEvents tsslbLoadInd As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents Timer1 As System.Windows.Forms.Timer
     Friend WithEvents SerialPort1 As System.IO.Ports.SerialPort
-    Friend WithEvents СправкаToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ОПрограммеToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents tsmiSaveKonfToFile As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ВерсияToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ПросмотрСправкиToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ФайлToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents tsmiLoadKonfFromFile As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
     Friend WithEvents НастройкиToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents tsmComPort As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ОПрограммеToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents СправкаToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents Timer2 As System.Windows.Forms.Timer
     Friend WithEvents SaveFileDialog1 As System.Windows.Forms.SaveFileDialog
     Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog

@@ -91,9 +91,9 @@ Partial Class BriraVel
         Me.tsslbLoadInd = New System.Windows.Forms.ToolStripStatusLabel()
         Me.Timer1 = New System.Windows.Forms.Timer(Me.components)
         Me.SerialPort1 = New System.IO.Ports.SerialPort(Me.components)
-        Me.СправкаToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ОПрограммеToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.tsmiSaveKonfToFile = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ВерсияToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ПросмотрСправкиToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ФайлToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.tsmiLoadKonfFromFile = New System.Windows.Forms.ToolStripMenuItem()
         Me.tsmiSaveTarrToFile = New System.Windows.Forms.ToolStripMenuItem()
@@ -104,7 +104,7 @@ Partial Class BriraVel
         Me.tsmKalibrovka = New System.Windows.Forms.ToolStripMenuItem()
         Me.tsmRus = New System.Windows.Forms.ToolStripMenuItem()
         Me.tsmEng = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ОПрограммеToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.СправкаToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.Timer2 = New System.Windows.Forms.Timer(Me.components)
         Me.SaveFileDialog1 = New System.Windows.Forms.SaveFileDialog()
         Me.OpenFileDialog1 = New System.Windows.Forms.OpenFileDialog()
@@ -1102,11 +1102,11 @@ Partial Class BriraVel
         '
         Me.SerialPort1.BaudRate = 19200
         '
-        'СправкаToolStripMenuItem
+        'ОПрограммеToolStripMenuItem
         '
-        Me.СправкаToolStripMenuItem.Name = "СправкаToolStripMenuItem"
-        Me.СправкаToolStripMenuItem.Size = New System.Drawing.Size(179, 22)
-        Me.СправкаToolStripMenuItem.Text = "О программе"
+        Me.ОПрограммеToolStripMenuItem.Name = "ОПрограммеToolStripMenuItem"
+        Me.ОПрограммеToolStripMenuItem.Size = New System.Drawing.Size(179, 22)
+        Me.ОПрограммеToolStripMenuItem.Text = "О программе"
         '
         'tsmiSaveKonfToFile
         '
@@ -1114,11 +1114,11 @@ Partial Class BriraVel
         Me.tsmiSaveKonfToFile.Size = New System.Drawing.Size(310, 22)
         Me.tsmiSaveKonfToFile.Text = "Сохранить конфигурацию в файл"
         '
-        'ВерсияToolStripMenuItem
+        'ПросмотрСправкиToolStripMenuItem
         '
-        Me.ВерсияToolStripMenuItem.Name = "ВерсияToolStripMenuItem"
-        Me.ВерсияToolStripMenuItem.Size = New System.Drawing.Size(179, 22)
-        Me.ВерсияToolStripMenuItem.Text = "Просмотр справки"
+        Me.ПросмотрСправкиToolStripMenuItem.Name = "ПросмотрСправкиToolStripMenuItem"
+        Me.ПросмотрСправкиToolStripMenuItem.Size = New System.Drawing.Size(179, 22)
+        Me.ПросмотрСправкиToolStripMenuItem.Text = "Просмотр справки"
         '
         'ФайлToolStripMenuItem
         '
@@ -1147,7 +1147,7 @@ Partial Class BriraVel
         '
         'MenuStrip1
         '
-        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ФайлToolStripMenuItem, Me.НастройкиToolStripMenuItem, Me.ОПрограммеToolStripMenuItem})
+        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ФайлToolStripMenuItem, Me.НастройкиToolStripMenuItem, Me.СправкаToolStripMenuItem})
         Me.MenuStrip1.Location = New System.Drawing.Point(0, 0)
         Me.MenuStrip1.Name = "MenuStrip1"
         Me.MenuStrip1.Size = New System.Drawing.Size(984, 24)
@@ -1186,12 +1186,12 @@ Partial Class BriraVel
         Me.tsmEng.Size = New System.Drawing.Size(181, 22)
         Me.tsmEng.Text = "English"
         '
-        'ОПрограммеToolStripMenuItem
+        'СправкаToolStripMenuItem
         '
-        Me.ОПрограммеToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ВерсияToolStripMenuItem, Me.СправкаToolStripMenuItem})
-        Me.ОПрограммеToolStripMenuItem.Name = "ОПрограммеToolStripMenuItem"
-        Me.ОПрограммеToolStripMenuItem.Size = New System.Drawing.Size(65, 20)
-        Me.ОПрограммеToolStripMenuItem.Text = "Справка"
+        Me.СправкаToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ПросмотрСправкиToolStripMenuItem, Me.ОПрограммеToolStripMenuItem})
+        Me.СправкаToolStripMenuItem.Name = "СправкаToolStripMenuItem"
+        Me.СправкаToolStripMenuItem.Size = New System.Drawing.Size(65, 20)
+        Me.СправкаToolStripMenuItem.Text = "Справка"
         '
         'Timer2
         '

@@ -200,25 +200,25 @@ Partial Public Class BriraVel
         tbOffset.Text = CStr(200L - CLng(uiVoltageInput))
     End Sub
 
-    Private Sub СправкаToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles СправкаToolStripMenuItem.Click
+    Private Sub ОПрограммеToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ОПрограммеToolStripMenuItem.Click
         ' О программе: the title with the version that Load puts in Me.Text.
-        MessageBox.Show(Me.Text, СправкаToolStripMenuItem.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
+        MessageBox.Show(Me.Text, ОПрограммеToolStripMenuItem.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
     End Sub
 
-    Private Sub ВерсияToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ВерсияToolStripMenuItem.Click
+    Private Sub ПросмотрСправкиToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ПросмотрСправкиToolStripMenuItem.Click
         If tsmRus.Checked = True Then
             MessageBox.Show("Информация: тип, серийный номер, версии и дата калибровки датчика." & vbNewLine &
                             "Конфигурация: усреднение, детектор, адрес, скорость и линия RS485; Сохранить данные конфигурации записывает их в датчик." & vbNewLine &
                             "Тарировка: текущее напряжение и давление, таблицы 1-3 (значение, мВ и нагрузка, кг); Сохранить данные тарировки записывает их в датчик." & vbNewLine &
                             "Обновление ПО: загрузка файла прошивки (.cod) и заводские настройки." & vbNewLine &
-                            "Файл: конфигурация (.sav) и таблицы (.sat) в файл и из файла. Настройки: порт и язык.", ВерсияToolStripMenuItem.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                            "Файл: конфигурация (.sav) и таблицы (.sat) в файл и из файла. Настройки: порт и язык.", ПросмотрСправкиToolStripMenuItem.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
         End If
         If tsmEng.Checked = True Then
             MessageBox.Show("Information: the sensor's type, serial number, versions and calibration date." & vbNewLine &
                             "Configuration: averaging, detector, address, baud and RS485 line; Save Configuration Data writes them to the sensor." & vbNewLine &
                             "Taring: the current voltage and pressure, tables 1-3 (value, mV and load, kg); Save Taring Data writes them to the sensor." & vbNewLine &
                             "Software Update: loads a firmware file (.cod) and restores the default settings." & vbNewLine &
-                            "File: the configuration (.sav) and the tables (.sat) to and from files. Settings: the port and the language.", ВерсияToolStripMenuItem.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                            "File: the configuration (.sav) and the tables (.sat) to and from files. Settings: the port and the language.", ПросмотрСправкиToolStripMenuItem.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
         End If
     End Sub
 

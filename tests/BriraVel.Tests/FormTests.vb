@@ -70,12 +70,12 @@ Public Class FormTests
         Harness.Settings.Language = "Rus"
         Using h As New Harness(port:="/dev/no-such-port")
             h.Pump(300)
-            h.Form.СправкаToolStripMenuItem.PerformClick()
+            h.Form.ОПрограммеToolStripMenuItem.PerformClick()
             Assert.Equal("TELVETIA DPS 485 User Configurator v1.2", h.Dialogs.Last())
-            h.Form.ВерсияToolStripMenuItem.PerformClick()
+            h.Form.ПросмотрСправкиToolStripMenuItem.PerformClick()
             Assert.StartsWith("Информация: тип, серийный номер", h.Dialogs.Last())
             h.Form.tsmEng.PerformClick()
-            h.Form.ВерсияToolStripMenuItem.PerformClick()
+            h.Form.ПросмотрСправкиToolStripMenuItem.PerformClick()
             Assert.StartsWith("Information: the sensor's type", h.Dialogs.Last())
             h.Form.tsmRus.PerformClick()
         End Using
