@@ -181,22 +181,22 @@ Partial Public Class BriraVel
         For i = 0 To 2
             Try
                 'проверка таблицы на недочеты
-                If DTDate(i).Rows.Count = 0 Then GoTo s1
+                If DTData(i).Rows.Count = 0 Then GoTo s1
                 ' Rules for every table: the volume in the first row is 0, volumes in later rows
                 ' are above 0, and detector values strictly increase. A DBNull or non-numeric cell
                 ' throws and is reported as a number format error.
-                If DTDate(i).Rows(0).Item(2) <> 0 Then
+                If DTData(i).Rows(0).Item(2) <> 0 Then
                     ' Exit Sub abandons the whole save. Tables after this one are not written, and
                     ' iKontrolAdresa, iPage and iFaza stay unchanged.
                     If (tsmRus.Checked) Then MessageBox.Show("Данные таблицы тарировки ошибочны! Нагрузка в первой строке должна быть равен 0", "Внимание!") : Exit Sub
                     If (tsmEng.Checked) Then MessageBox.Show("Erroneous Data Table Taring! Volume in the first row must be 0", "Attention!") : Exit Sub
                 End If
-                For j As Integer = 0 To DTDate(i).Rows.Count - 2
-                    If DTDate(i).Rows(j + 1).Item(2) <= 0 Then
+                For j As Integer = 0 To DTData(i).Rows.Count - 2
+                    If DTData(i).Rows(j + 1).Item(2) <= 0 Then
                         If (tsmRus.Checked) Then MessageBox.Show("Данные таблицы тарировки ошибочны! Объем во второй и далее строках не должен быть равен 0 или отрицательный.", "Внимание!") : Exit Sub
                         If (tsmEng.Checked) Then MessageBox.Show("Erroneous Data Table Taring! The volume in the second and further Lines must not be set to 0 or negative.", "Attention!!") : Exit Sub
                     End If
-                    If (DTDate(i).Rows(j).Item(1) >= DTDate(i).Rows(j + 1).Item(1)) Then
+                    If (DTData(i).Rows(j).Item(1) >= DTData(i).Rows(j + 1).Item(1)) Then
                         If (tsmRus.Checked) Then MessageBox.Show("Данные таблицы тарировки ошибочны! Предыдущее значение детектора не может быть больше либо равно следующему.", "Внимание!") : Exit Sub
                         If (tsmEng.Checked) Then MessageBox.Show("Erroneous Data Table Taring! The previous Value of the Detector can not be greater than or equal to the following.", "Attention!") : Exit Sub
                     End If
@@ -213,38 +213,38 @@ Partial Public Class BriraVel
                 DTKoefFile.Rows.Add()
                 ' The leading guard sits at 99% of the first detector value with slope 0. For
                 ' example, 1000 becomes 990. Assigning to UInteger rounds the product.
-                ui = DTDate(i).Rows(0).Item(1) * 0.99
+                ui = DTData(i).Rows(0).Item(1) * 0.99
                 ' Column 0 is the 1-based node number, equal to the row count just after Add.
                 DTKoefFile.Rows(DTKoefFile.Rows.Count - 1).Item(0) = DTKoefFile.Rows.Count
                 DTKoefFile.Rows(DTKoefFile.Rows.Count - 1).Item(1) = ui
                 DTKoefFile.Rows(DTKoefFile.Rows.Count - 1).Item(2) = 0.0#
                 'добавляем первый резервный узел степени для работы в начале таблицы, за пределами нижней грани, чтобы не искать край таблицы, а сразу отнял и - стоп
                 DTKoefFile.Rows.Add()
-                ui = DTDate(i).Rows(0).Item(1)
+                ui = DTData(i).Rows(0).Item(1)
                 DTKoefFile.Rows(DTKoefFile.Rows.Count - 1).Item(0) = DTKoefFile.Rows.Count
                 DTKoefFile.Rows(DTKoefFile.Rows.Count - 1).Item(1) = ui
                 DTKoefFile.Rows(DTKoefFile.Rows.Count - 1).Item(2) = 0.0#
                 'ищем все точки перегиба. первый и посл.элемент таблицы точки не составляют, т.к. у меня значения это не верхняя грань, а нижняя
-                For j As Integer = 1 To DTDate(i).Rows.Count - 1
+                For j As Integer = 1 To DTData(i).Rows.Count - 1
                     ' Slope is the volume added per detector unit over segment j-1..j. Equal
                     ' consecutive slopes merge into one node whose detector value moves up to the
                     ' segment end. For example, rows (100,0),(200,50),(300,50) give a single node
                     ' at 300 with slope 0.5. The comparison is exact, so slopes that differ only
                     ' by rounding still make separate nodes.
-                    f = DTDate(i).Rows(j).Item(2) / (DTDate(i).Rows(j).Item(1) - DTDate(i).Rows(j - 1).Item(1))
+                    f = DTData(i).Rows(j).Item(2) / (DTData(i).Rows(j).Item(1) - DTData(i).Rows(j - 1).Item(1))
                     If f <> DTKoefFile.Rows(DTKoefFile.Rows.Count - 1).Item(2) Then
                         DTKoefFile.Rows.Add()
                         DTKoefFile.Rows(DTKoefFile.Rows.Count - 1).Item(0) = DTKoefFile.Rows.Count
                         DTKoefFile.Rows(DTKoefFile.Rows.Count - 1).Item(2) = f
                     End If
-                    ui = DTDate(i).Rows(j).Item(1)
+                    ui = DTData(i).Rows(j).Item(1)
                     DTKoefFile.Rows(DTKoefFile.Rows.Count - 1).Item(1) = ui
                 Next j
                 'добавляем резервный узел
                 DTKoefFile.Rows.Add()
                 ' The closing guard sits at 101% of the last detector value, for example 5000
                 ' becomes 5050. Its slope of 1000000 marks the end of the table.
-                ui = DTDate(i).Rows(DTDate(i).Rows.Count - 1).Item(1) * 1.01
+                ui = DTData(i).Rows(DTData(i).Rows.Count - 1).Item(1) * 1.01
                 DTKoefFile.Rows(DTKoefFile.Rows.Count - 1).Item(0) = DTKoefFile.Rows.Count
                 DTKoefFile.Rows(DTKoefFile.Rows.Count - 1).Item(1) = ui
                 DTKoefFile.Rows(DTKoefFile.Rows.Count - 1).Item(2) = 1000000.0#
@@ -408,7 +408,7 @@ s1:
             uiExchange = 1
         Else
             'таблицы Калибровки
-            DataGridView1.DataSource = DTDate
+            DataGridView1.DataSource = DTData
             uiExchange = 0
         End If
     End Sub

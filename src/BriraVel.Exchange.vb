@@ -11,7 +11,7 @@ Partial Public Class BriraVel
     Dim bufferFlashFile(3072) As Byte
     Dim iFaza As Integer = 0
     Dim iErrorRS232Kol As Integer = 0
-    Dim DTDate(2) As DataTable
+    Dim DTData(2) As DataTable
     Dim uiCOMPortOn As UInteger = 0
     Dim uiExchange As UInteger = 0
     Dim u32Password As UInteger = 4096 * 32  ' = 0x20000uL

@@ -124,7 +124,7 @@ Partial Public Class BriraVel
             ' DTKoef is cleared for each table, so after the loop it holds only the records of
             ' table 2.
             DTKoef.Clear()
-            DTDate(x).Clear()
+            DTData(x).Clear()
             ' Three tables of 0x150 bytes start at 0x800, each with 42 records of 8 bytes. A
             ' record is a UInt32 reading at +0 and a Single coefficient at +4, both low byte
             ' first. Table 2 ends at 0xBEF, inside the 0xC00 buffer.
@@ -152,14 +152,14 @@ Partial Public Class BriraVel
                     DTKoef.Rows(DTKoef.Rows.Count - 1).Item(2) = sha
                     ' 1000000 ends the table, but that record has already been added to DTKoef.
                     If sha = 1000000 Then Exit For
-                    ' The first record gets no DTDate row. Each later row gets load = (reading -
+                    ' The first record gets no DTData row. Each later row gets load = (reading -
                     ' previous reading) * its own coefficient. Example: readings 1000 then 1500
                     ' with coefficient 2.0 give a load of 1000.
                     If iAdr > &H800 + &H150 * x Then
-                        DTDate(x).Rows.Add()
-                        DTDate(x).Rows(DTDate(x).Rows.Count - 1).Item(0) = DTDate(x).Rows.Count.ToString
-                        DTDate(x).Rows(DTDate(x).Rows.Count - 1).Item(1) = BitConverter.ToUInt32(Buff, 0)
-                        DTDate(x).Rows(DTDate(x).Rows.Count - 1).Item(2) = (DTKoef.Rows(DTKoef.Rows.Count - 1).Item(1) - DTKoef.Rows(DTKoef.Rows.Count - 2).Item(1)) * sha
+                        DTData(x).Rows.Add()
+                        DTData(x).Rows(DTData(x).Rows.Count - 1).Item(0) = DTData(x).Rows.Count.ToString
+                        DTData(x).Rows(DTData(x).Rows.Count - 1).Item(1) = BitConverter.ToUInt32(Buff, 0)
+                        DTData(x).Rows(DTData(x).Rows.Count - 1).Item(2) = (DTKoef.Rows(DTKoef.Rows.Count - 1).Item(1) - DTKoef.Rows(DTKoef.Rows.Count - 2).Item(1)) * sha
                     End If
                 End If
             Next
@@ -224,20 +224,20 @@ Partial Public Class BriraVel
         DTKoef.Columns.Add("Koeff", Type.GetType("System.Decimal"))
 
         For x As Integer = 0 To 2
-            DTDate(x) = New DataTable("MyDataTable")
-            DTDate(x).Columns.Add("№", Type.GetType("System.Int32"))
+            DTData(x) = New DataTable("MyDataTable")
+            DTData(x).Columns.Add("№", Type.GetType("System.Int32"))
             If tsmRus.Checked = True Then
-                DTDate(x).Columns.Add("Значение, мВ", Type.GetType("System.Int32"))
-                DTDate(x).Columns.Add("Нагрузка, кг", Type.GetType("System.Decimal"))
+                DTData(x).Columns.Add("Значение, мВ", Type.GetType("System.Int32"))
+                DTData(x).Columns.Add("Нагрузка, кг", Type.GetType("System.Decimal"))
             End If
             If tsmEng.Checked = True Then
-                DTDate(x).Columns.Add("Value, mV", Type.GetType("System.Int32"))
-                DTDate(x).Columns.Add("Load, kg", Type.GetType("System.Decimal"))
+                DTData(x).Columns.Add("Value, mV", Type.GetType("System.Int32"))
+                DTData(x).Columns.Add("Load, kg", Type.GetType("System.Decimal"))
             End If
         Next
 
-        DataGridView1.DataSource = DTDate(0)
-        ' Sorting is off so that grid row indexes match DTDate row indexes, which
+        DataGridView1.DataSource = DTData(0)
+        ' Sorting is off so that grid row indexes match DTData row indexes, which
         ' btnDeleteZap_Click uses to pick the row to delete.
         DataGridView1.Columns(0).SortMode = DataGridViewColumnSortMode.NotSortable
         DataGridView1.Columns(1).SortMode = DataGridViewColumnSortMode.NotSortable
@@ -725,25 +725,25 @@ Partial Public Class BriraVel
     Private Sub btnAddZapis_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddZapis.Click
         ' The first row is forced to a load of 0 as the zero point. Later rows take
         ' ComboBox1.Text, and an unparsable value becomes 0.
-        DTDate(uiSelTable).Rows.Add()
-        DTDate(uiSelTable).Rows(DTDate(uiSelTable).Rows.Count - 1).Item(0) = DTDate(uiSelTable).Rows.Count.ToString
+        DTData(uiSelTable).Rows.Add()
+        DTData(uiSelTable).Rows(DTData(uiSelTable).Rows.Count - 1).Item(0) = DTData(uiSelTable).Rows.Count.ToString
         Try
-            DTDate(uiSelTable).Rows(DTDate(uiSelTable).Rows.Count - 1).Item(1) = uiVoltageInputAfterFilter
+            DTData(uiSelTable).Rows(DTData(uiSelTable).Rows.Count - 1).Item(1) = uiVoltageInputAfterFilter
         Catch ex As Exception
-            DTDate(uiSelTable).Rows(DTDate(uiSelTable).Rows.Count - 1).Item(1) = 0
+            DTData(uiSelTable).Rows(DTData(uiSelTable).Rows.Count - 1).Item(1) = 0
         End Try
-        If DTDate(uiSelTable).Rows.Count > 1 Then
+        If DTData(uiSelTable).Rows.Count > 1 Then
             Try
-                DTDate(uiSelTable).Rows(DTDate(uiSelTable).Rows.Count - 1).Item(2) = Me.ComboBox1.Text
+                DTData(uiSelTable).Rows(DTData(uiSelTable).Rows.Count - 1).Item(2) = Me.ComboBox1.Text
             Catch ex As Exception
-                DTDate(uiSelTable).Rows(DTDate(uiSelTable).Rows.Count - 1).Item(2) = 0
+                DTData(uiSelTable).Rows(DTData(uiSelTable).Rows.Count - 1).Item(2) = 0
             End Try
         Else
-            DTDate(uiSelTable).Rows(DTDate(uiSelTable).Rows.Count - 1).Item(2) = 0
+            DTData(uiSelTable).Rows(DTData(uiSelTable).Rows.Count - 1).Item(2) = 0
         End If
         ' Keeps the newest row in view, with about seven rows shown.
-        If DTDate(uiSelTable).Rows.Count > 7 Then
-            DataGridView1.FirstDisplayedScrollingRowIndex = DTDate(uiSelTable).Rows.Count - 7
+        If DTData(uiSelTable).Rows.Count > 7 Then
+            DataGridView1.FirstDisplayedScrollingRowIndex = DTData(uiSelTable).Rows.Count - 7
         Else
             DataGridView1.FirstDisplayedScrollingRowIndex = 0
         End If
@@ -760,9 +760,9 @@ Partial Public Class BriraVel
         Try
             ' Renumbering assumes Delete removed the row at once, which DataTable does for rows
             ' still in the Added state. A missing current row throws and is ignored.
-            DTDate(uiSelTable).Rows(dgvrSelect.Index).Delete()
-            For x As Integer = 0 To DTDate(uiSelTable).Rows.Count - 1
-                DTDate(uiSelTable).Rows(x).Item(0) = (x + 1)
+            DTData(uiSelTable).Rows(dgvrSelect.Index).Delete()
+            For x As Integer = 0 To DTData(uiSelTable).Rows.Count - 1
+                DTData(uiSelTable).Rows(x).Item(0) = (x + 1)
             Next
         Catch ex As Exception
 
@@ -775,12 +775,12 @@ Partial Public Class BriraVel
         If DataGridView1.CurrentRow Is Nothing Then Exit Sub
         Dim iRow As Integer = DataGridView1.CurrentRow.Index
         Dim iNew As Integer = iRow + If(sender Is btnAppZapis, -1, 1)
-        If iRow >= DTDate(uiSelTable).Rows.Count Or iNew < 0 Or iNew >= DTDate(uiSelTable).Rows.Count Then Exit Sub
-        Dim oZapis() As Object = DTDate(uiSelTable).Rows(iRow).ItemArray
-        DTDate(uiSelTable).Rows(iRow).ItemArray = DTDate(uiSelTable).Rows(iNew).ItemArray
-        DTDate(uiSelTable).Rows(iNew).ItemArray = oZapis
-        For x As Integer = 0 To DTDate(uiSelTable).Rows.Count - 1
-            DTDate(uiSelTable).Rows(x).Item(0) = (x + 1)
+        If iRow >= DTData(uiSelTable).Rows.Count Or iNew < 0 Or iNew >= DTData(uiSelTable).Rows.Count Then Exit Sub
+        Dim oZapis() As Object = DTData(uiSelTable).Rows(iRow).ItemArray
+        DTData(uiSelTable).Rows(iRow).ItemArray = DTData(uiSelTable).Rows(iNew).ItemArray
+        DTData(uiSelTable).Rows(iNew).ItemArray = oZapis
+        For x As Integer = 0 To DTData(uiSelTable).Rows.Count - 1
+            DTData(uiSelTable).Rows(x).Item(0) = (x + 1)
         Next
         DataGridView1.CurrentCell = DataGridView1.Rows(iNew).Cells(DataGridView1.CurrentCell.ColumnIndex)
     End Sub
@@ -790,7 +790,7 @@ Partial Public Class BriraVel
         If tsmRus.Checked = True Then Result = MessageBox.Show("Вы хотите удалить все записи?", "Внимание!", MessageBoxButtons.YesNo, MessageBoxIcon.Warning)
         If tsmEng.Checked = True Then Result = MessageBox.Show("You want to delete all Records?", "Attention!", MessageBoxButtons.YesNo, MessageBoxIcon.Warning)
         If Result = DialogResult.No Then Exit Sub
-        DTDate(uiSelTable).Clear()
+        DTData(uiSelTable).Clear()
 
     End Sub
 

@@ -32,10 +32,10 @@ Partial Public Class BriraVel
                 DataGridView1.EndEdit()
                 'сначала записываем данные  по воздуху затем по машинному маслу потом по испаряющейся жидкости
                 For cc = 0 To 2
-                    For rr = 0 To DTDate(cc).Rows.Count - 1
-                        writer.Write(DTDate(cc).Rows(rr).Item(0).ToString + " ")
-                        writer.Write(DTDate(cc).Rows(rr).Item(1).ToString + " ")
-                        writer.Write(DTDate(cc).Rows(rr).Item(2).ToString + vbCrLf)
+                    For rr = 0 To DTData(cc).Rows.Count - 1
+                        writer.Write(DTData(cc).Rows(rr).Item(0).ToString + " ")
+                        writer.Write(DTData(cc).Rows(rr).Item(1).ToString + " ")
+                        writer.Write(DTData(cc).Rows(rr).Item(2).ToString + vbCrLf)
                     Next
                     writer.Write(vbCrLf)
                 Next
@@ -82,12 +82,12 @@ Partial Public Class BriraVel
                 For ii = 0 To 2
                     ' Each table is cleared before its block is parsed, so a load that fails midway
                     ' does not restore the previous contents.
-                    DTDate(ii).Clear()
+                    DTData(ii).Clear()
                     ' A block ends at a blank line or at end of file, because ReadLine returning
                     ' Nothing compares equal to "". A missing block therefore leaves that table
                     ' cleared and empty.
                     While s <> ""
-                        DTDate(ii).Rows.Add()
+                        DTData(ii).Rows.Add()
                         mas = s.Split(New Char() {" "c, vbTab(0)})
                         iRow = 0
                         ' The column index advances even for empty tokens, so "1  2" puts 2 into the
@@ -95,7 +95,7 @@ Partial Public Class BriraVel
                         ' earlier tables loaded and the current one partly filled.
                         For Each str As String In mas
                             If str.Trim <> "" Then
-                                DTDate(ii).Rows.Item(DTDate(ii).Rows.Count - 1).Item(iRow) = str
+                                DTData(ii).Rows.Item(DTData(ii).Rows.Count - 1).Item(iRow) = str
                             End If
                             iRow += 1
                         Next
@@ -175,11 +175,11 @@ Partial Public Class BriraVel
             If TypeName(ctrl) = "RadioButton" Then
                 RB1 = CType(ctrl, RadioButton)
                 ' The selected table is keyed by TabIndex, so the three buttons must have TabIndex
-                ' 0, 1 and 2 to match the DTDate indices. Unchecking the others fires this handler
+                ' 0, 1 and 2 to match the DTData indices. Unchecking the others fires this handler
                 ' again, but it exits at the Checked test.
                 If RB1.TabIndex = RB.TabIndex Then
                     uiSelTable = RB.TabIndex
-                    DataGridView1.DataSource = DTDate(uiSelTable)
+                    DataGridView1.DataSource = DTData(uiSelTable)
                 Else
                     RB1.Checked = False
                 End If

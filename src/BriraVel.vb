@@ -3,7 +3,7 @@ Partial Public Class BriraVel
     Inherits System.Windows.Forms.Form
 
     Dim iPage As Integer                        ' Счетчик отправки пакетов прошивки
-    Dim DTKoef As DataTable                  ' Таблица текущих коэффициентов (на основе DTDate)
+    Dim DTKoef As DataTable                  ' Таблица текущих коэффициентов (на основе DTData)
     Dim DTKoefFile As DataTable              ' Таблица коэффициентов из файла
     Dim iKontrolAdresa As Integer               ' Переменная для сравнения адресов (для дискретного доступа)
     Dim iKolFF As Integer
