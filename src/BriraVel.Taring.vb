@@ -4,9 +4,6 @@ Imports System.IO.Ports
 Partial Public Class BriraVel
     Inherits System.Windows.Forms.Form
 
-#Region " переменные класса "
-
-
 #Region " --------------------- Тарировка --------------------- "
     Private Sub tsmiSaveTarrToFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmiSaveTarrToFile.Click
         Dim sFile As String
@@ -124,8 +121,6 @@ Partial Public Class BriraVel
         End Try
     End Sub
 
-
-#End Region
 
 #End Region
     Private Sub btnReloadDat_Click(sender As Object, e As EventArgs) Handles btnReloadDat.Click
