@@ -101,7 +101,6 @@ Partial Public Class BriraVel
                     If ii <> 2 Then
                         s = sr.ReadLine()
                     Else
-                        sr.Close()
                         If tsmRus.Checked Then
                             tsslbLoadInd.Text = "Данные загружены"
                         End If
